@@ -331,7 +331,7 @@ Proc_Err:
         l_stage = 24
         l_continue = True
         If l_parseResult = -1 Then
-            m_engine.writeToLog(Me, functionName, "Email appointment rejected: " & l_replyNote)
+            m_engine.writeToLog(Me, functionName, "Email appointment rejected: " & l_replyText)
             l_helpWanted = GetSetting(YSUtil_GetAppTitle(), m_section, "EmailHelpWanted", "0")
             If l_helpWanted Then
                 l_stage = 26
