@@ -295,7 +295,6 @@ Proc_Err:
         Const functionName = "ProcessEmail"
         On Error GoTo Proc_Err
 
-        Dim l_replyNote As String = ""
         Dim l_replyText As String = ""
         Dim l_replySignature As String
         Dim l_parse As CParse
