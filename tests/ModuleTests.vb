@@ -74,6 +74,27 @@ Public Class ModuleTests
                           "  Kind regards, Carol" & vbCrLf & vbCrLf & "Subject: Review", l_reply.Body)
     End Sub
 
+    <Fact>
+    Public Sub SendsNoConfirmationWhenTheCalendarCannotTakeTheRequest()
+        Dim l_boxes As New Timer With {.Interval = 50}
+
+        'Close the error messages that the failed add shows
+        AddHandler l_boxes.Tick,
+            Sub()
+                For Each l_form As Form In Application.OpenForms.OfType(Of Form)().ToArray()
+                    If l_form.Text = "ApptsByEmail.AddToSchedule" Then l_form.Close()
+                Next
+            End Sub
+        StartModule(m_engine)
+        l_boxes.Start()
+        'The clash search runs to the day after the Start, which the last day of the calendar has not
+        Request("Start: " & Written(Date.MaxValue.Date.AddHours(10)))
+        l_boxes.Stop()
+
+        Assert.Empty(Calendar)
+        Assert.Empty(Sent)
+    End Sub
+
     <Theory>
     <InlineData(10, 10.5, 51)>
     <InlineData(10.5, 11.5, 52)>

@@ -366,7 +366,7 @@ Proc_Err:
                 l_replySignature = l_replySignature & YSUtil_GetHelpForControl(m_langStrings, 49) & CStr(l_item.Start) & "."
                 m_engine.writeToLog(Me, functionName, "Reply message generated: " & l_replySignature)
                 l_repliesWanted = GetSetting(YSUtil_GetAppTitle(), m_section, "RepliesWanted", "1")
-                If l_repliesWanted <> 0 Then
+                If l_addToSchedule And l_repliesWanted <> 0 Then
                     'send it!
                     l_stage = 38
                     ReplyToMessage(email, l_replySignature)
