@@ -296,7 +296,7 @@ Proc_Err:
         On Error GoTo Proc_Err
 
         Dim l_replyText As String = ""
-        Dim l_replySignature As String
+        Dim l_replyMessage As String
         Dim l_parse As CParse
         Dim l_item As Object
         Dim l_body As String
@@ -347,9 +347,9 @@ Proc_Err:
             l_stage = 30
             If CDate(l_item.Start) < Now Then
                 l_stage = 32
-                l_replySignature = YSUtil_GetHelpForControl(m_langStrings, 46) & vbCrLf & vbCrLf & YSUtil_GetHelpForControl(m_langStrings, 56) & l_replyText
+                l_replyMessage = YSUtil_GetHelpForControl(m_langStrings, 46) & vbCrLf & vbCrLf & YSUtil_GetHelpForControl(m_langStrings, 56) & l_replyText
                 m_engine.writeToLog(Me, functionName, "Email appointment now rejected (it occurs in the past)")
-                ReplyToMessage(email, l_replySignature)
+                ReplyToMessage(email, l_replyMessage)
             Else
                 'It's not in the past, try to add it to the calendar now
                 l_stage = 34
@@ -359,17 +359,17 @@ Proc_Err:
                 'Generate reply note...
                 'Check to see if we need to reply to (acknowledge) the sender
                 l_stage = 36
-                l_replySignature = YSUtil_GetHelpForControl(m_langStrings, 46) & vbCrLf & vbCrLf & YSUtil_GetHelpForControl(m_langStrings, 47)
+                l_replyMessage = YSUtil_GetHelpForControl(m_langStrings, 46) & vbCrLf & vbCrLf & YSUtil_GetHelpForControl(m_langStrings, 47)
                 If l_result <> "" Then
-                    l_replySignature = l_replySignature & vbCrLf & YSUtil_GetHelpForControl(m_langStrings, 48) & l_result
+                    l_replyMessage = l_replyMessage & vbCrLf & YSUtil_GetHelpForControl(m_langStrings, 48) & l_result
                 End If
-                l_replySignature = l_replySignature & YSUtil_GetHelpForControl(m_langStrings, 49) & CStr(l_item.Start) & "."
-                m_engine.writeToLog(Me, functionName, "Reply message generated: " & l_replySignature)
+                l_replyMessage = l_replyMessage & YSUtil_GetHelpForControl(m_langStrings, 49) & CStr(l_item.Start) & "."
+                m_engine.writeToLog(Me, functionName, "Reply message generated: " & l_replyMessage)
                 l_repliesWanted = GetSetting(YSUtil_GetAppTitle(), m_section, "RepliesWanted", "1")
                 If l_addToSchedule And l_repliesWanted <> 0 Then
                     'send it!
                     l_stage = 38
-                    ReplyToMessage(email, l_replySignature)
+                    ReplyToMessage(email, l_replyMessage)
                 End If
                 l_stage = 40
             End If
