@@ -152,10 +152,6 @@ Proc_Err:
 
     End Function
 
-    Private Function YSInspectorDeactivate(ByVal inspector As Outlook.Inspector) As Integer
-
-    End Function
-
     Private Function YSInspectorOpen(ByVal inspector As Outlook.Inspector) As Integer _
            Implements ElnetoInterfaceEngine.IModuleAPI.YSInspectorOpen
 
@@ -171,7 +167,7 @@ Proc_Err:
 
     End Function
 
-    Private Function IModuleAPI_YSInspectorDeactivate(ByVal inspector As Outlook.Inspector) As Integer _
+    Private Function YSInspectorDeactivate(ByVal inspector As Outlook.Inspector) As Integer _
            Implements ElnetoInterfaceEngine.IModuleAPI.YSInspectorDeactivate
 
     End Function
