@@ -258,7 +258,6 @@ Proc_Err:
             l_watchSubject = LCase(l_watchSubject)
 
             'Trap Line Number
-            l_line = 16
             l_line = 28
             l_item = CreateObject("SSOutlook.SSSafeMailItem")
             l_line = 30
@@ -419,7 +418,6 @@ Proc_Err:
         Dim l_appts As Outlook.Items
         Dim l_appt As Object
         Dim l_restrictString As String
-        Dim l_apptCount As Integer
         Dim l_apptIndex As Integer
         AddToSchedule = False
         Dim l_ol As Outlook.Application = m_engine.olApp
