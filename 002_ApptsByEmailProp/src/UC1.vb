@@ -11,7 +11,7 @@ Imports ElnetoShared.CYSUtil
 Partial Public Class UC1
     Implements IModulePropAPI
 
-#Region " Win32 Constants "
+#Region " Constants "
 
     ''' <summary>
     ''' This one name is used for the registry section and for the language strings.
@@ -197,7 +197,7 @@ ErrorHandler:
             Dim ctrl As Object
 
             For Each ctrl In MyBase.Controls
-                ' Set the enabled property for all all controls on this control
+                ' Set the enabled property for all controls on this control
                 ctrl.Enabled = Value
             Next
 
